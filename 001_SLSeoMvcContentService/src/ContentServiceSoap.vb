@@ -1,0 +1,20 @@
+Imports System.ServiceModel
+
+
+
+<System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "3.0.0.0"),  _
+ System.ServiceModel.ServiceContractAttribute(Namespace:="http://www.contoso.example/SeoMvc/ContentService/07/2009/", ConfigurationName:="ContentService.ContentServiceSoap")>  _
+Public Interface ContentServiceSoap
+    
+    ''' <summary>
+    ''' AsyncPattern pairs this with EndGetContent as one GetContent operation; ReplyAction "*"
+    ''' accepts replies with any action.
+    ''' </summary>
+    <System.ServiceModel.OperationContractAttribute(AsyncPattern:=true, Action:="http://www.contoso.example/SeoMvc/ContentService/07/2009/GetContent", ReplyAction:="*")>  _
+    Function BeginGetContent(ByVal request As GetContentRequest, ByVal callback As System.AsyncCallback, ByVal asyncState As Object) As System.IAsyncResult
+    
+    ''' <summary>
+    ''' Takes the IAsyncResult returned by BeginGetContent; needs no attribute of its own.
+    ''' </summary>
+    Function EndGetContent(ByVal result As System.IAsyncResult) As GetContentResponse
+End Interface
