@@ -18,3 +18,31 @@ Public Interface ContentServiceSoap
     ''' </summary>
     Function EndGetContent(ByVal result As System.IAsyncResult) As GetContentResponse
 End Interface
+
+<System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
+Partial Public Class GetContentRequest
+    
+    <System.ServiceModel.MessageBodyMemberAttribute(Name:="GetContent", [Namespace]:="http://www.contoso.example/SeoMvc/ContentService/07/2009/")>  _
+    Public Body As GetContentRequestBody
+End Class
+
+<System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://www.contoso.example/SeoMvc/ContentService/07/2009/")>  _
+Partial Public Class GetContentRequestBody
+    
+    <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false)>  _
+    Public contentName As String
+End Class
+
+<System.ServiceModel.MessageContractAttribute(IsWrapped:=false)>  _
+Partial Public Class GetContentResponse
+    
+    <System.ServiceModel.MessageBodyMemberAttribute(Name:="GetContentResponse", [Namespace]:="http://www.contoso.example/SeoMvc/ContentService/07/2009/")>  _
+    Public Body As GetContentResponseBody
+End Class
+
+<System.Runtime.Serialization.DataContractAttribute([Namespace]:="http://www.contoso.example/SeoMvc/ContentService/07/2009/")>  _
+Partial Public Class GetContentResponseBody
+    
+    <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false)>  _
+    Public GetContentResult As String
+End Class
