@@ -18,9 +18,9 @@ Public Class XmlPageMappingsController
         Dim mappingDoc = XDocument.Load(GetFilePath())
 
         ' Case-insensitive suffix match: an empty silverlightUrl attribute matches every address,
-        ' and a missing one throws. The order attribute sorts as text, so "10" precedes "9", and
+        ' and a missing one throws. Mappings sort by their order attribute as a number, and
         ' the first match wins.
-        Dim htmlUrls = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Where silverlightUrl.ToLowerInvariant.EndsWith(mapping.@silverlightUrl.ToLowerInvariant) Order By mapping.@order Select mapping.@htmlUrl
+        Dim htmlUrls = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Where silverlightUrl.ToLowerInvariant.EndsWith(mapping.@silverlightUrl.ToLowerInvariant) Order By CInt(mapping.@order) Select mapping.@htmlUrl
 
         Return FormatUrl(silverlightUrl, htmlUrls)
     End Function
@@ -29,7 +29,7 @@ Public Class XmlPageMappingsController
 
         Dim mappingDoc = XDocument.Load(GetFilePath())
 
-        Dim silverlightUrls = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Where htmlUrl.ToLowerInvariant.EndsWith(mapping.@htmlUrl.ToLowerInvariant) Order By mapping.@order Select mapping.@silverlightUrl
+        Dim silverlightUrls = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Where htmlUrl.ToLowerInvariant.EndsWith(mapping.@htmlUrl.ToLowerInvariant) Order By CInt(mapping.@order) Select mapping.@silverlightUrl
 
         Return FormatUrl(htmlUrl, silverlightUrls)
     End Function
@@ -38,9 +38,9 @@ Public Class XmlPageMappingsController
 
         Dim mappingDoc = XDocument.Load(GetFilePath())
 
-        ' Sorted by order as text before CInt, so entries follow textual order; an unparseable
+        ' Sorted by order as a number; an unparseable
         ' lastModified or order throws.
-        Dim siteMapEntries = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Order By mapping.@order Select New PageMappingInfo With {.ChangeFrequency = mapping.@changeFrequency, .HtmlUrl = mapping.@htmlUrl, .LastModified = CDate(mapping.@lastModified), .Order = CInt(mapping.@order), .Priority = mapping.@priority, .SilverlightUrl = mapping.@silverlightUrl}
+        Dim siteMapEntries = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Order By CInt(mapping.@order) Select New PageMappingInfo With {.ChangeFrequency = mapping.@changeFrequency, .HtmlUrl = mapping.@htmlUrl, .LastModified = CDate(mapping.@lastModified), .Order = CInt(mapping.@order), .Priority = mapping.@priority, .SilverlightUrl = mapping.@silverlightUrl}
 
         Return siteMapEntries.ToList
     End Function
