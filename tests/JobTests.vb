@@ -7,17 +7,17 @@ Public Class JobTests
     Private Shared ReadOnly Root As String = Path.GetFullPath(AppDomain.CurrentDomain.BaseDirectory & "/../../../../")
     Private Const Ns As String = "http://pagemappings.example/PageMappings/07/2009/"
 
-    Private Shared Function Post(ByVal path As String, ByVal contentType As String, ByVal body As String) As String
+    Private Shared Function Post(ByVal path As String, ByVal contentType As String, ByVal body As String, Optional ByVal soapAction As String = Nothing) As String
         Using client As New WebClient()
             client.Headers("Content-Type") = contentType
-            client.Headers("SOAPAction") = """" & Ns & "GetHtmlUrl"""
+            If soapAction IsNot Nothing Then client.Headers("SOAPAction") = soapAction
             Return client.UploadString(Host & "/PageMappingsService.asmx" & path, body)
         End Using
     End Function
 
     Private Shared Function GetHtmlUrlOverSoap(ByVal silverlightUrl As String) As String
         Dim envelope = <Envelope xmlns="http://schemas.xmlsoap.org/soap/envelope/"><Body><GetHtmlUrl xmlns="http://pagemappings.example/PageMappings/07/2009/"><silverlightUrl><%= silverlightUrl %></silverlightUrl></GetHtmlUrl></Body></Envelope>
-        Return XDocument.Parse(Post("", "text/xml", envelope.ToString())).Descendants(XName.Get("GetHtmlUrlResult", Ns)).Single().Value
+        Return XDocument.Parse(Post("", "text/xml", envelope.ToString(), """" & Ns & "GetHtmlUrl""")).Descendants(XName.Get("GetHtmlUrlResult", Ns)).Single().Value
     End Function
 
     <Fact>
