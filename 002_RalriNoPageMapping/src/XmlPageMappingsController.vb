@@ -38,8 +38,7 @@ Public Class XmlPageMappingsController
 
         Dim mappingDoc = XDocument.Load(GetFilePath())
 
-        ' Sorted by order as a number; an unparseable
-        ' lastModified or order throws.
+        ' Sorted by order as a number; an unparseable lastModified or order throws.
         Dim siteMapEntries = From mapping In mappingDoc.Elements("PageMappings").Elements("PageMapping") Order By CInt(mapping.@order) Select New PageMappingInfo With {.ChangeFrequency = mapping.@changeFrequency, .HtmlUrl = mapping.@htmlUrl, .LastModified = CDate(mapping.@lastModified), .Order = CInt(mapping.@order), .Priority = mapping.@priority, .SilverlightUrl = mapping.@silverlightUrl}
 
         Return siteMapEntries.ToList
